@@ -1,4 +1,4 @@
-<%@ page language="VB" autoeventwireup="false" codefile="default.aspx.vb" inherits="admin_browserextension_default" validaterequest="true" strict="true" viewStateEncryptionMode="Always" EnableSessionState="True"%>
+<%@ page language="VB" autoeventwireup="false" codebehind="default.aspx.vb" inherits="admin_browserextension_default" validaterequest="true" strict="true" viewStateEncryptionMode="Always" EnableSessionState="True"%>
 
 <!DOCTYPE html>
 

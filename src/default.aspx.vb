@@ -99,7 +99,11 @@ Partial Class admin_browserextension_default
     End Sub
 
     Protected Sub RadGrid1_ItemDataBound(sender As Object, e As Telerik.Web.UI.GridItemEventArgs) Handles RadGrid1.ItemDataBound
-
+        ' Each row's Delete item carries the row's keys in the form that RadMenu1_ItemClick splits.
+        If TypeOf e.Item Is GridDataItem Then
+            Dim item As GridDataItem = CType(e.Item, GridDataItem)
+            CType(item.FindControl("RadMenu1"), RadMenu).Items(0).Items(0).Value = item.GetDataKeyValue("SettingID") & "¿" & item.GetDataKeyValue("URL")
+        End If
     End Sub
 
     Protected Sub AddButton_Click(sender As Object, e As EventArgs) Handles AddButton.Click

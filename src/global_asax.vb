@@ -1,0 +1,10 @@
+Namespace ASP
+
+    ''' <summary>
+    ''' The site's application class, which the page's ApplicationInstance names.
+    ''' </summary>
+    Public Class global_asax
+        Inherits System.Web.HttpApplication
+    End Class
+
+End Namespace
