@@ -35,7 +35,7 @@ http {
 CONF
 PATH=$PWD/stubs:$PATH MONO_IOMAP=all fastcgi-mono-server4 /applications=/:"$SITE"/ /socket=tcp:127.0.0.1:$((PORT + 1)) > "$RUN/fastcgi.log" 2>&1 &
 echo $! > "$RUN/fastcgi.pid"
-nginx -c "$RUN/nginx.conf" &
+nginx -c "$RUN/nginx.conf" >> "$RUN/nginx.log" 2>&1 &
 echo $! > "$RUN/nginx.pid"
 until curl -sf -o /dev/null -u admin:admin "http://127.0.0.1:$PORT/error/nonsecurityadmin.aspx"; do sleep 1; done
 echo "Site: http://127.0.0.1:$PORT/default.aspx"
