@@ -129,7 +129,7 @@ Public Class GridTemplateColumn
 
     Public Property DataType As String
 
-    Public Property AllowFiltering As Boolean = True
+    Public Property AllowFiltering As Boolean
 
     Public Property FilterControlWidth As Unit
 

@@ -19,7 +19,7 @@ Public Class RadListBox
     ''' <summary>
     ''' The order of SortItems: "Ascending" or "Descending".
     ''' </summary>
-    Public Property Sort As String = "Ascending"
+    Public Property Sort As String
 
     ''' <summary>
     ''' The first selected item, or Nothing.

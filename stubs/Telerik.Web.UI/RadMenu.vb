@@ -17,16 +17,8 @@ Public Class RadMenu
     ''' <summary>
     ''' Every item of the menu, each parent before its children.
     ''' </summary>
-    Private Function AllItems() As List(Of RadMenuItem)
-        Dim found As New List(Of RadMenuItem)
-        Dim addItems As Action(Of List(Of RadMenuItem)) = Sub(items)
-                                                              For Each item As RadMenuItem In items
-                                                                  found.Add(item)
-                                                                  addItems(item.Items)
-                                                              Next
-                                                          End Sub
-        addItems(Items)
-        Return found
+    Private Shared Function AllItems(items As List(Of RadMenuItem)) As List(Of RadMenuItem)
+        Return items.SelectMany(Function(item) {item}.Concat(AllItems(item.Items))).ToList()
     End Function
 
     Public Sub New()
@@ -41,7 +33,7 @@ Public Class RadMenu
         writer.RenderBeginTag(HtmlTextWriterTag.Ul)
         For Each item As RadMenuItem In items
             writer.RenderBeginTag(HtmlTextWriterTag.Li)
-            If item.PostBack Then writer.AddAttribute(HtmlTextWriterAttribute.Href, Page.ClientScript.GetPostBackClientHyperlink(Me, AllItems().IndexOf(item).ToString()))
+            If item.PostBack Then writer.AddAttribute(HtmlTextWriterAttribute.Href, Page.ClientScript.GetPostBackClientHyperlink(Me, AllItems(Me.Items).IndexOf(item).ToString()))
             writer.RenderBeginTag(HtmlTextWriterTag.A)
             If item.ImageUrl <> "" Then
                 writer.AddAttribute(HtmlTextWriterAttribute.Src, ResolveUrl(item.ImageUrl))
@@ -57,20 +49,20 @@ Public Class RadMenu
     End Sub
 
     Public Sub RaisePostBackEvent(eventArgument As String) Implements IPostBackEventHandler.RaisePostBackEvent
-        RaiseEvent ItemClick(Me, New RadMenuEventArgs(AllItems()(CInt(eventArgument))))
+        RaiseEvent ItemClick(Me, New RadMenuEventArgs(AllItems(Items)(CInt(eventArgument))))
     End Sub
 
     Protected Overrides Function SaveViewState() As Object
-        Return New Pair(MyBase.SaveViewState(), AllItems().Select(Function(item) item.Value).ToArray())
+        Return New Pair(MyBase.SaveViewState(), AllItems(Items).Select(Function(item) item.Value).ToArray())
     End Function
 
     Protected Overrides Sub LoadViewState(savedState As Object)
         Dim state As Pair = CType(savedState, Pair)
         MyBase.LoadViewState(state.First)
         Dim values As String() = CType(state.Second, String())
-        Dim items As List(Of RadMenuItem) = AllItems()
+        Dim menuItems As List(Of RadMenuItem) = AllItems(Items)
         For i As Integer = 0 To values.Length - 1
-            items(i).Value = values(i)
+            menuItems(i).Value = values(i)
         Next
     End Sub
 
