@@ -8,6 +8,7 @@ if [ "$1" = stop ]; then
   for pid in "$RUN"/*.pid; do [ -f "$pid" ] && kill "$(cat "$pid")"; rm -f "$pid"; done
   exit 0
 fi
+[ -f "$RUN/nginx.pid" ] && kill -0 "$(cat "$RUN/nginx.pid")" 2>/dev/null && { echo "The site runs already; \"bash start.sh stop\" stops it." >&2; exit 1; }
 [ -f src/bin/App.dll ] || dotnet build src/App.vbproj || exit 1
 mkdir -p "$RUN"
 cat > "$RUN/nginx.conf" <<CONF
@@ -37,6 +38,9 @@ PATH=$PWD/stubs:$PATH MONO_IOMAP=all fastcgi-mono-server4 /applications=/:"$SITE
 echo $! > "$RUN/fastcgi.pid"
 nginx -c "$RUN/nginx.conf" >> "$RUN/nginx.log" 2>&1 &
 echo $! > "$RUN/nginx.pid"
-until curl -sf -o /dev/null -u admin:admin "http://127.0.0.1:$PORT/error/nonsecurityadmin.aspx"; do sleep 1; done
+until curl -sf -o /dev/null -u admin:admin "http://127.0.0.1:$PORT/error/nonsecurityadmin.aspx"; do
+  kill -0 "$(cat "$RUN/fastcgi.pid")" && kill -0 "$(cat "$RUN/nginx.pid")" || { echo "The site did not start: see $RUN/fastcgi.log and $RUN/nginx.log" >&2; RUN=$RUN bash "$0" stop; exit 1; }
+  sleep 1
+done
 echo "Site: http://127.0.0.1:$PORT/default.aspx"
 echo "Sign in as admin/admin (security administrator) or user/user (without the role)."

@@ -1,3 +1,4 @@
+Imports System.IO
 Imports System.Text.RegularExpressions
 Imports Xunit
 
@@ -43,6 +44,25 @@ Public Class PageTests
     End Sub
 
     <Fact>
+    Public Sub StartEndsWithAnErrorWhenTheSiteRunsAlreadyOrCannotListen()
+        ' Started again with its own port and run folder, the site keeps the pid file that stops it.
+        Dim nginxPid As String = File.ReadAllText(Path.Combine(Site.Folder, "run", "nginx.pid"))
+        Assert.Equal(1, Start(Site.Port, "run"))
+        Assert.Equal(nginxPid, File.ReadAllText(Path.Combine(Site.Folder, "run", "nginx.pid")))
+        ' A start on the port below this site's gives its FastCGI server this site's port, where nginx listens.
+        Assert.Equal(1, Start(Site.Port - 1, "run-busy"))
+    End Sub
+
+    Private Function Start(port As Integer, run As String) As Integer
+        Dim script As New ProcessStartInfo("bash", "start.sh") With {.WorkingDirectory = Path.Combine(Site.Folder, "../../.."), .UseShellExecute = False}
+        script.EnvironmentVariables("PORT") = port.ToString()
+        script.EnvironmentVariables("RUN") = Path.Combine(Site.Folder, run)
+        Dim started As Process = Process.Start(script)
+        Assert.True(started.WaitForExit(60000))
+        Return started.ExitCode
+    End Function
+
+    <Fact>
     Public Sub UserWithoutTheRoleIsSentToTheRefusalPage()
         Dim browser As New Browser(Site, "user")
         Assert.Equal("/error/nonsecurityadmin.aspx", browser.Get("default.aspx").Headers.Location.OriginalString)
@@ -50,17 +70,18 @@ Public Class PageTests
     End Sub
 
     <Fact>
-    Public Sub SaveStoresTheFourSettingsAndThePageOpenedAgainShowsThem()
+    Public Sub SaveStoresTheFourSettingsAndThePageOpenedAgainShowsThemInAnotherSessionToo()
+        Dim other As Browser = OpenAsAdministrator()
         Dim browser As Browser = OpenAsAdministrator()
         browser.Post("__EVENTTARGET", "SaveButton", "BEAutoLogoutAfterClose", "False", "AttemptBrowserFormFill", "True", "BEAutoLogoutIdle", "30", "BrowserExtURL", "https://save.example.com")
         Assert.Contains("displayPopupMessage('Browser Extension Settings successfully saved.');", browser.Page)
         Assert.Equal({"BEAutoLogoutAfterClose|False", "AttemptBrowserFormFill|True", "BEAutoLogoutIdle|30", "BrowserExtURL|https://save.example.com"},
                      Site.Sql("SELECT SettingName, SettingValue FROM BrowserExtensionSettings ORDER BY rowid"))
-        browser.Open()
-        Assert.Contains("name=""BEAutoLogoutAfterClose"" value=""False"" checked=""checked""", browser.Page)
-        Assert.Contains("name=""AttemptBrowserFormFill"" value=""True"" checked=""checked""", browser.Page)
-        Assert.Contains("value=""30"" maxlength=""1000"" name=""BEAutoLogoutIdle""", browser.Page)
-        Assert.Contains("value=""https://save.example.com"" maxlength=""200"" name=""BrowserExtURL""", browser.Page)
+        other.Open()
+        Assert.Contains("name=""BEAutoLogoutAfterClose"" value=""False"" checked=""checked""", other.Page)
+        Assert.Contains("name=""AttemptBrowserFormFill"" value=""True"" checked=""checked""", other.Page)
+        Assert.Contains("value=""30"" maxlength=""1000"" name=""BEAutoLogoutIdle""", other.Page)
+        Assert.Contains("value=""https://save.example.com"" maxlength=""200"" name=""BrowserExtURL""", other.Page)
     End Sub
 
     <Fact>
@@ -118,6 +139,15 @@ Public Class PageTests
         browser.Post("GrantButton" & tab, ">>", results, "0")
         Assert.Equal({AllUsers}, browser.ListTexts(permissions))
         Assert.Equal({"0|0"}, Site.Sql("SELECT UserID, SecurityGroupID FROM " & table))
+
+        ' Granted twice, a user is listed and stored twice; revoking one entry leaves the other.
+        For Each grant As Integer In {1, 2}
+            Search(browser, tab, "smith", "User")
+            browser.Post("GrantButton" & tab, ">>", results, "0")
+        Next
+        browser.Post("RevokeButton" & tab, "<<", permissions, "1")
+        Assert.Equal({AllUsers, "John Smith"}, browser.ListTexts(permissions))
+        Assert.Equal({"0|0", "jsmith|"}, Site.Sql("SELECT UserID, SecurityGroupID FROM " & table))
     End Sub
 
     <Fact>

@@ -78,8 +78,11 @@ Namespace Passwordstate
             Execute("INSERT INTO " & table & " (SecurityGroupID, UserID) VALUES (?, ?)", securityGroupID, userID)
         End Sub
 
+        ''' <summary>
+        ''' Removes one entry: an entry granted twice is listed twice, and each revoke takes one.
+        ''' </summary>
         Private Shared Sub RemovePermission(table As String, securityGroupID As String, userID As String)
-            Execute("DELETE FROM " & table & " WHERE SecurityGroupID = ? AND UserID = ?", securityGroupID, userID)
+            Execute("DELETE FROM " & table & " WHERE rowid IN (SELECT rowid FROM " & table & " WHERE SecurityGroupID = ? AND UserID = ? LIMIT 1)", securityGroupID, userID)
         End Sub
 
     End Class

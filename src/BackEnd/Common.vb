@@ -7,18 +7,18 @@ Namespace Passwordstate
 
         ''' <summary>
         ''' Signs in a session that has no UserID yet: the user is the account that the web server signed
-        ''' in. The stored browser extension settings and this server's PassiveNode flag (web.config's
-        ''' appSettings) go into the session.
+        ''' in. Then the browser extension settings as stored now and this server's PassiveNode flag
+        ''' (web.config's appSettings) go into the session.
         ''' </summary>
         Public Shared Sub QuerySessionStatus(path As String)
             Dim context As HttpContext = HttpContext.Current
             If context.Session("UserID") Is Nothing Then
                 context.Session("UserID") = context.Request.ServerVariables("REMOTE_USER")
-                For Each setting As DataRow In Query("SELECT SettingName, SettingValue FROM BrowserExtensionSettings").Rows
-                    context.Session(setting("SettingName")) = setting("SettingValue")
-                Next
-                context.Session("PassiveNode") = ConfigurationManager.AppSettings("PassiveNode")
             End If
+            For Each setting As DataRow In Query("SELECT SettingName, SettingValue FROM BrowserExtensionSettings").Rows
+                context.Session(setting("SettingName")) = setting("SettingValue")
+            Next
+            context.Session("PassiveNode") = ConfigurationManager.AppSettings("PassiveNode")
         End Sub
 
         ''' <summary>
