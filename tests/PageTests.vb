@@ -47,20 +47,11 @@ Public Class PageTests
     Public Sub StartEndsWithAnErrorWhenTheSiteRunsAlreadyOrCannotListen()
         ' Started again with its own port and run folder, the site keeps the pid file that stops it.
         Dim nginxPid As String = File.ReadAllText(Path.Combine(Site.Folder, "run", "nginx.pid"))
-        Assert.Equal(1, Start(Site.Port, "run"))
+        Assert.Equal(1, Site.StartScript("", Site.Port, "run"))
         Assert.Equal(nginxPid, File.ReadAllText(Path.Combine(Site.Folder, "run", "nginx.pid")))
         ' A start on the port below this site's gives its FastCGI server this site's port, where nginx listens.
-        Assert.Equal(1, Start(Site.Port - 1, "run-busy"))
+        Assert.Equal(1, Site.StartScript("", Site.Port - 1, "run-busy"))
     End Sub
-
-    Private Function Start(port As Integer, run As String) As Integer
-        Dim script As New ProcessStartInfo("bash", "start.sh") With {.WorkingDirectory = Path.Combine(Site.Folder, "../../.."), .UseShellExecute = False}
-        script.EnvironmentVariables("PORT") = port.ToString()
-        script.EnvironmentVariables("RUN") = Path.Combine(Site.Folder, run)
-        Dim started As Process = Process.Start(script)
-        Assert.True(started.WaitForExit(60000))
-        Return started.ExitCode
-    End Function
 
     <Fact>
     Public Sub UserWithoutTheRoleIsSentToTheRefusalPage()

@@ -31,20 +31,25 @@ Public Class Site
             Dim config As String = Path.Combine(Folder, "web.config")
             File.WriteAllText(config, File.ReadAllText(config).Replace("""PassiveNode"" value=""False""", """PassiveNode"" value=""True"""))
         End If
-        StartScript("")
+        StartScript("", port, "run")
         ' The first request creates the database; the tests' users and groups go in beside the seeded ones.
         Call New Browser(Me, "admin").Open()
         Sql("INSERT INTO Users VALUES ('jsmith', 'John', 'Smith', 0), ('mjones', 'Mary', 'Jones', 0), ('ksmith', 'Kate', 'Smith', 1);" &
             "INSERT INTO SecurityGroups VALUES (1, 'Domain Admins', 1, 0), (2, 'Local Team', 0, 0), (3, 'Remote Team', 0, 1)")
     End Sub
 
-    Private Sub StartScript(arguments As String)
+    ''' <summary>
+    ''' Runs start.sh for this site's folder, on a port and with a run folder of the site's, and returns its exit code.
+    ''' </summary>
+    Public Function StartScript(arguments As String, port As Integer, run As String) As Integer
         Dim start As New ProcessStartInfo("bash", "start.sh " & arguments) With {.WorkingDirectory = Root, .UseShellExecute = False}
-        start.EnvironmentVariables("PORT") = Port.ToString()
+        start.EnvironmentVariables("PORT") = port.ToString()
         start.EnvironmentVariables("SITE") = Folder
-        start.EnvironmentVariables("RUN") = Path.Combine(Folder, "run")
-        Process.Start(start).WaitForExit()
-    End Sub
+        start.EnvironmentVariables("RUN") = Path.Combine(Folder, run)
+        Dim script As Process = Process.Start(start)
+        script.WaitForExit(60000)
+        Return script.ExitCode
+    End Function
 
     ''' <summary>
     ''' Runs SQL on the site's database and returns the rows, each as its values joined by "|".
@@ -63,7 +68,7 @@ Public Class Site
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        StartScript("stop")
+        StartScript("stop", Port, "run")
     End Sub
 
 End Class
