@@ -126,8 +126,6 @@ Partial Class admin_browserextension_default
     ''' search list when it is not already granted. This runs only on first load.
     ''' </summary>
     Public Sub QueryAllowedToUseExtension()
-        Dim strExpandedNodeKeyValue As String = ""
-        Dim strCheckedNodeKeyValue As String = ""
         Dim dt As New DataTable
         Dim blnItemFound As Boolean = False
 
@@ -144,7 +142,6 @@ Partial Class admin_browserextension_default
                 ' of "0" marks the all-users entry, and any other UserID is a single user.
                 If dr("UserID").ToString = "" Then
                     Dim rlBoxItem As RadListBoxItem = New RadListBoxItem(dr("UserSecurityGroup").ToString, dr("SecurityGroupID").ToString)
-                    Dim rlBoxItem2 As RadListBoxItem = New RadListBoxItem(dr("UserSecurityGroup").ToString, dr("SecurityGroupID").ToString)
 
                     ' Rows from this query flag Active Directory groups as "1", while the group
                     ' search flags them as "True". Each check must match the format of its own
@@ -157,9 +154,6 @@ Partial Class admin_browserextension_default
                         rlBoxItem.Attributes.Add("SecurityGroupID", dr("SecurityGroupID"))
 
                         rlBoxItem.Attributes.Add("MemberType", "Active Directory Security Group")
-                        rlBoxItem2.Attributes.Add("UserID", "")
-                        rlBoxItem2.Attributes.Add("SecurityGroupID", dr("SecurityGroupID"))
-                        rlBoxItem2.Attributes.Add("MemberType", "Active Directory Security Group")
 
                     Else
 
@@ -168,9 +162,6 @@ Partial Class admin_browserextension_default
                         rlBoxItem.Attributes.Add("UserID", "")
                         rlBoxItem.Attributes.Add("SecurityGroupID", dr("SecurityGroupID"))
                         rlBoxItem.Attributes.Add("MemberType", "Local Security Group")
-                        rlBoxItem2.Attributes.Add("UserID", "")
-                        rlBoxItem2.Attributes.Add("SecurityGroupID", dr("SecurityGroupID"))
-                        rlBoxItem2.Attributes.Add("MemberType", "Local Security Group")
 
                     End If
 
@@ -178,27 +169,21 @@ Partial Class admin_browserextension_default
 
                 ElseIf dr("UserID").ToString = "0" Then
                     Dim rlBoxItem1 = New RadListBoxItem("* All Users and Security Groups", "0")
-                    Dim rlBoxItem2 = New RadListBoxItem("* All Users and Security Groups", "0")
 
                     rlBoxItem1.ImageUrl = "~/images/allusers_12x12.png"
                     rlBoxItem1.ToolTip = "All Users and Security Groups"
                     rlBoxItem1.Attributes.Add("UserID", "0")
                     rlBoxItem1.Attributes.Add("SecurityGroupID", "0")
-                    rlBoxItem2.Attributes.Add("UserID", "0")
-                    rlBoxItem2.Attributes.Add("SecurityGroupID", "0")
 
                     PermissionsListBox1.Items.Add(rlBoxItem1)
 
                 Else
                     Dim rlBoxItem As RadListBoxItem = New RadListBoxItem(dr("UserSecurityGroup").ToString, dr("UserID").ToString)
-                    Dim rlBoxItem2 As RadListBoxItem = New RadListBoxItem(dr("UserSecurityGroup").ToString, dr("UserID").ToString)
 
                     rlBoxItem.ImageUrl = "~/images/useraccount_12x12.png"
                     rlBoxItem.ToolTip = dr("UserSecurityGroup").ToString & " (" & dr("UserID").ToString & ")"
                     rlBoxItem.Attributes.Add("UserID", dr("UserID").ToString)
                     rlBoxItem.Attributes.Add("SecurityGroupID", "")
-                    rlBoxItem2.Attributes.Add("UserID", dr("UserID").ToString)
-                    rlBoxItem2.Attributes.Add("SecurityGroupID", "")
                     PermissionsListBox1.Items.Add(rlBoxItem)
 
                 End If
@@ -273,7 +258,6 @@ Partial Class admin_browserextension_default
     End Sub
 
     Public Sub QueryUserAccounts1(strSearchResultsListBox As String)
-        Dim strExpandedNodeKeyValue As String = ""
         Dim strSearchString As String = ""
         Dim dt As New DataTable
         Dim blnItemFound As Boolean = False
@@ -336,7 +320,6 @@ Partial Class admin_browserextension_default
 
         If SearchTextBox1.Text <> "" Then
 
-            Dim strExpandedNodeKeyValue As String = ""
             Dim strSearchString As String = ""
             Dim dt As New DataTable
             Dim blnItemFound As Boolean = False
@@ -499,8 +482,6 @@ Partial Class admin_browserextension_default
     ''' using PermissionsListBox2 and SearchResultsListBox2.
     ''' </summary>
     Public Sub QueryPreventUsersFromSaving()
-        Dim strExpandedNodeKeyValue As String = ""
-        Dim strCheckedNodeKeyValue As String = ""
         Dim dt As New DataTable
         Dim blnItemFound As Boolean = False
 
@@ -515,7 +496,6 @@ Partial Class admin_browserextension_default
 
                 If dr("UserID").ToString = "" Then
                     Dim rlBoxItem As RadListBoxItem = New RadListBoxItem(dr("UserSecurityGroup").ToString, dr("SecurityGroupID").ToString)
-                    Dim rlBoxItem2 As RadListBoxItem = New RadListBoxItem(dr("UserSecurityGroup").ToString, dr("SecurityGroupID").ToString)
 
                     If dr("ADSecurityGroup").ToString = "1" Then
 
@@ -525,9 +505,6 @@ Partial Class admin_browserextension_default
                         rlBoxItem.Attributes.Add("SecurityGroupID", dr("SecurityGroupID"))
 
                         rlBoxItem.Attributes.Add("MemberType", "Active Directory Security Group")
-                        rlBoxItem2.Attributes.Add("UserID", "")
-                        rlBoxItem2.Attributes.Add("SecurityGroupID", dr("SecurityGroupID"))
-                        rlBoxItem2.Attributes.Add("MemberType", "Active Directory Security Group")
 
                     Else
 
@@ -536,9 +513,6 @@ Partial Class admin_browserextension_default
                         rlBoxItem.Attributes.Add("UserID", "")
                         rlBoxItem.Attributes.Add("SecurityGroupID", dr("SecurityGroupID"))
                         rlBoxItem.Attributes.Add("MemberType", "Local Security Group")
-                        rlBoxItem2.Attributes.Add("UserID", "")
-                        rlBoxItem2.Attributes.Add("SecurityGroupID", dr("SecurityGroupID"))
-                        rlBoxItem2.Attributes.Add("MemberType", "Local Security Group")
 
                     End If
 
@@ -546,27 +520,21 @@ Partial Class admin_browserextension_default
 
                 ElseIf dr("UserID").ToString = "0" Then
                     Dim rlBoxItem1 = New RadListBoxItem("* All Users and Security Groups", "0")
-                    Dim rlBoxItem2 = New RadListBoxItem("* All Users and Security Groups", "0")
 
                     rlBoxItem1.ImageUrl = "~/images/allusers_12x12.png"
                     rlBoxItem1.ToolTip = "All Users and Security Groups"
                     rlBoxItem1.Attributes.Add("UserID", "0")
                     rlBoxItem1.Attributes.Add("SecurityGroupID", "0")
-                    rlBoxItem2.Attributes.Add("UserID", "0")
-                    rlBoxItem2.Attributes.Add("SecurityGroupID", "0")
 
                     PermissionsListBox2.Items.Add(rlBoxItem1)
 
                 Else
                     Dim rlBoxItem As RadListBoxItem = New RadListBoxItem(dr("UserSecurityGroup").ToString, dr("UserID").ToString)
-                    Dim rlBoxItem2 As RadListBoxItem = New RadListBoxItem(dr("UserSecurityGroup").ToString, dr("UserID").ToString)
 
                     rlBoxItem.ImageUrl = "~/images/useraccount_12x12.png"
                     rlBoxItem.ToolTip = dr("UserSecurityGroup").ToString & " (" & dr("UserID").ToString & ")"
                     rlBoxItem.Attributes.Add("UserID", dr("UserID").ToString)
                     rlBoxItem.Attributes.Add("SecurityGroupID", "")
-                    rlBoxItem2.Attributes.Add("UserID", dr("UserID").ToString)
-                    rlBoxItem2.Attributes.Add("SecurityGroupID", "")
                     PermissionsListBox2.Items.Add(rlBoxItem)
 
                 End If
@@ -637,7 +605,6 @@ Partial Class admin_browserextension_default
 
 
     Public Sub QueryUserAccounts2(strSearchResultsListBox As String)
-        Dim strExpandedNodeKeyValue As String = ""
         Dim strSearchString As String = ""
         Dim dt As New DataTable
         Dim blnItemFound As Boolean = False
@@ -698,7 +665,6 @@ Partial Class admin_browserextension_default
 
         If SearchTextBox2.Text <> "" Then
 
-            Dim strExpandedNodeKeyValue As String = ""
             Dim strSearchString As String = ""
             Dim dt As New DataTable
             Dim blnItemFound As Boolean = False
