@@ -72,7 +72,7 @@ Partial Class admin_browserextension_default
     End Sub
 
     Protected Sub RadMenu1_ItemClick(ByVal sender As Object, ByVal e As RadMenuEventArgs)
-        Dim strCmdArg As String = e.Item.Value.ToString()
+        Dim strCmdArg As String = e.Item.Value
         Dim strArgs As String()
 
         ' The menu item value holds two fields joined by "¿": an integer ID and a text field. For
@@ -126,7 +126,7 @@ Partial Class admin_browserextension_default
     ''' search list when it is not already granted. This runs only on first load.
     ''' </summary>
     Public Sub QueryAllowedToUseExtension()
-        Dim dt As New DataTable
+        Dim dt As DataTable
         Dim blnItemFound As Boolean = False
 
         dt = BrowserExtension.QueryAllowedToUseExtension()
@@ -259,7 +259,7 @@ Partial Class admin_browserextension_default
 
     Public Sub QueryUserAccounts1(strSearchResultsListBox As String)
         Dim strSearchString As String = ""
-        Dim dt As New DataTable
+        Dim dt As DataTable
         Dim blnItemFound As Boolean = False
 
         ' An empty search box does nothing and leaves the results list as the caller left it.
@@ -321,7 +321,7 @@ Partial Class admin_browserextension_default
         If SearchTextBox1.Text <> "" Then
 
             Dim strSearchString As String = ""
-            Dim dt As New DataTable
+            Dim dt As DataTable
             Dim blnItemFound As Boolean = False
 
             If SearchTextBox1.Text = "*" Then
@@ -436,7 +436,7 @@ Partial Class admin_browserextension_default
                     ' Grant and revoke read the UserID and SecurityGroupID attributes rather than
                     ' the item value. Every item put into either list must carry both attributes:
                     ' a user has an empty SecurityGroupID and a group has an empty UserID.
-                    BrowserExtension.AddAllowedToUseExtension(SearchResultsListBox1.SelectedItem.Attributes("SecurityGroupID").ToString(), SearchResultsListBox1.SelectedItem.Attributes("UserID").ToString())
+                    BrowserExtension.AddAllowedToUseExtension(SearchResultsListBox1.SelectedItem.Attributes("SecurityGroupID"), SearchResultsListBox1.SelectedItem.Attributes("UserID"))
 
                     PermissionsListBox1.Items.Add(SearchResultsListBox1.SelectedItem)
 
@@ -462,7 +462,7 @@ Partial Class admin_browserextension_default
 
                 ' Revoking moves the entry back to the search results so it can be granted again
                 ' without a new search.
-                BrowserExtension.RemoveAllowedToUseExtension(PermissionsListBox1.SelectedItem.Attributes("SecurityGroupID").ToString(), PermissionsListBox1.SelectedItem.Attributes("UserID").ToString())
+                BrowserExtension.RemoveAllowedToUseExtension(PermissionsListBox1.SelectedItem.Attributes("SecurityGroupID"), PermissionsListBox1.SelectedItem.Attributes("UserID"))
 
                 SearchResultsListBox1.Items.Add(PermissionsListBox1.SelectedItem)
 
@@ -482,7 +482,7 @@ Partial Class admin_browserextension_default
     ''' using PermissionsListBox2 and SearchResultsListBox2.
     ''' </summary>
     Public Sub QueryPreventUsersFromSaving()
-        Dim dt As New DataTable
+        Dim dt As DataTable
         Dim blnItemFound As Boolean = False
 
         dt = BrowserExtension.QueryPreventUsersFromSaving()
@@ -606,7 +606,7 @@ Partial Class admin_browserextension_default
 
     Public Sub QueryUserAccounts2(strSearchResultsListBox As String)
         Dim strSearchString As String = ""
-        Dim dt As New DataTable
+        Dim dt As DataTable
         Dim blnItemFound As Boolean = False
 
         If SearchTextBox2.Text <> "" Then
@@ -666,7 +666,7 @@ Partial Class admin_browserextension_default
         If SearchTextBox2.Text <> "" Then
 
             Dim strSearchString As String = ""
-            Dim dt As New DataTable
+            Dim dt As DataTable
             Dim blnItemFound As Boolean = False
 
             If SearchTextBox2.Text = "*" Then
@@ -780,7 +780,7 @@ Partial Class admin_browserextension_default
                     PermissionsListBox2.Items.Clear()
                     PermissionsListBox2.Items.Add(SearchResultsListBox2.SelectedItem)
                 Else
-                    BrowserExtension.AddPreventUsersSaveLogins(SearchResultsListBox2.SelectedItem.Attributes("SecurityGroupID").ToString(), SearchResultsListBox2.SelectedItem.Attributes("UserID").ToString())
+                    BrowserExtension.AddPreventUsersSaveLogins(SearchResultsListBox2.SelectedItem.Attributes("SecurityGroupID"), SearchResultsListBox2.SelectedItem.Attributes("UserID"))
 
                     PermissionsListBox2.Items.Add(SearchResultsListBox2.SelectedItem)
 
@@ -804,7 +804,7 @@ Partial Class admin_browserextension_default
 
                 ' Lifting the bar moves the entry back to the search results so it can be barred
                 ' again.
-                BrowserExtension.RemovePreventUsersSaveLogins(PermissionsListBox2.SelectedItem.Attributes("SecurityGroupID").ToString(), PermissionsListBox2.SelectedItem.Attributes("UserID").ToString())
+                BrowserExtension.RemovePreventUsersSaveLogins(PermissionsListBox2.SelectedItem.Attributes("SecurityGroupID"), PermissionsListBox2.SelectedItem.Attributes("UserID"))
 
                 SearchResultsListBox2.Items.Add(PermissionsListBox2.SelectedItem)
 
@@ -830,7 +830,7 @@ Partial Class admin_browserextension_default
         strJavascript = "displayPopupMessage('Browser Extension Settings successfully saved.');"
         ' The script runs when the response loads in the browser. A second registration with the
         ' key "RunJavascript" in the same request is dropped.
-        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "RunJavascript", strJavascript.ToString(), True)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "RunJavascript", strJavascript, True)
 
     End Sub
 
